@@ -190,6 +190,63 @@ Namespace ScanWS
         End Sub
     End Class
     
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="Post_Result", WrapperNamespace:="urn:microsoft-dynamics-schemas/codeunit/ScanWS", IsWrapped:=true)>  _
+    Public Class Post_Result
+        
+        <System.ServiceModel.MessageBodyMemberAttribute([Namespace]:="urn:microsoft-dynamics-schemas/codeunit/ScanWS", Order:=0)>  _
+        Public response As WMSCommunication.ScanWS.reponse
+    End Class
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="PostException_Result", WrapperNamespace:="urn:microsoft-dynamics-schemas/codeunit/ScanWS", IsWrapped:=true)>  _
+    Public Class PostException_Result
+        
+        <System.ServiceModel.MessageBodyMemberAttribute([Namespace]:="urn:microsoft-dynamics-schemas/codeunit/ScanWS", Order:=0)>  _
+        Public response As WMSCommunication.ScanWS.reponse
+    End Class
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="PostGeoLocations", WrapperNamespace:="urn:microsoft-dynamics-schemas/codeunit/ScanWS", IsWrapped:=true)>  _
+    Public Class PostGeoLocations
+        
+        <System.ServiceModel.MessageBodyMemberAttribute([Namespace]:="urn:microsoft-dynamics-schemas/codeunit/ScanWS", Order:=0)>  _
+        Public xml As String
+    End Class
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="PostGeoLocations_Result", WrapperNamespace:="urn:microsoft-dynamics-schemas/codeunit/ScanWS", IsWrapped:=true)>  _
+    Public Class PostGeoLocations_Result
+    End Class
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="StandardNavError", WrapperNamespace:="urn:microsoft-dynamics-schemas/codeunit/ScanWS", IsWrapped:=true)>  _
+    Public Class StandardNavError
+        
+        <System.ServiceModel.MessageBodyMemberAttribute([Namespace]:="urn:microsoft-dynamics-schemas/codeunit/ScanWS", Order:=0)>  _
+        Public exception As String
+    End Class
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="StandardNavError_Result", WrapperNamespace:="urn:microsoft-dynamics-schemas/codeunit/ScanWS", IsWrapped:=true)>  _
+    Public Class StandardNavError_Result
+        
+        <System.ServiceModel.MessageBodyMemberAttribute([Namespace]:="urn:microsoft-dynamics-schemas/codeunit/ScanWS", Order:=0)>  _
+        Public return_value As Boolean
+    End Class
+    
     ''' <summary>
     ''' The parameterless constructor selects the configured endpoint for the contract
     ''' ScanWS.ScanWS_Port. It throws when none or several are configured.
