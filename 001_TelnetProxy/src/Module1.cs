@@ -306,6 +306,12 @@ namespace TelnetProxy
                         else
                         {
                             Key = Console.ReadKey(true);
+                            // Mono reads the terminal's Backspace with a KeyChar of 0; the erase
+                            // goes by '\b'.
+                            if (Key.Key == ConsoleKey.Backspace)
+                            {
+                                Key = new ConsoleKeyInfo('\b', ConsoleKey.Backspace, false, false, false);
+                            }
                         }
                     }
                     catch (Exception)
