@@ -26,6 +26,7 @@ namespace TelnetProxy
         /// </summary>
         public string Beep(string BeepSeq)
         {
+            bool Opened = false;
             try
             {
                 // A zero return means no pipe, so nothing is written and close is not called.
@@ -33,6 +34,7 @@ namespace TelnetProxy
                 {
                     return "Unable to connect";
                 }
+                Opened = true;
 
                 string buf;
                 string[] Sequence;
@@ -66,12 +68,16 @@ namespace TelnetProxy
                     PragmaWritePipe(ref buf, 1);
                 }
 
-                // This is skipped when a conversion or write throws, so the pipe is then left
-                // open.
+                // This is skipped when a conversion or write throws; the catch then closes the
+                // pipe.
                 PragmaCloseClientPipe();
             }
             catch (Exception e)
             {
+                if (Opened)
+                {
+                    PragmaCloseClientPipe();
+                }
                 return e.Message;
             }
 
