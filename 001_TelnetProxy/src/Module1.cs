@@ -356,7 +356,7 @@ namespace TelnetProxy
                         DoPostBack = WMSCommunication.IsPostbackLine();
                     }
                     // Tab displays next input position
-                    if (Key.Key == ConsoleKey.Tab & (WMSCommunication.IsInputPosition() | WMSCommunication.IsPrevInputPosition()))
+                    if (Key.Key == ConsoleKey.Tab & Key.Modifiers != ConsoleModifiers.Shift & (WMSCommunication.IsInputPosition() | WMSCommunication.IsPrevInputPosition()))
                     {
                         Screenposition NextPosition = WMSCommunication.NextInputPosition();
                         if (NextPosition != null)
