@@ -76,13 +76,12 @@ namespace TelnetProxy
         public static string Decrypt(string cipherText, string key)
         {
             byte[] builtInSalt = { 0x50, 0x4C, 0x41, 0x43, 0x45, 0x48, 0x4F, 0x4C, 0x44, 0x45, 0x52, 0x30, 0x31 };
-            string localKey = key;
             // Spaces are turned back into '+', since a Base64 '+' can arrive as a space once it
             // has passed through a command line or URL.
             byte[] cipherBytes = Convert.FromBase64String(cipherText.Replace(" ", "+"));
             using (Aes aes = Aes.Create())
             {
-                Rfc2898DeriveBytes pdb = new Rfc2898DeriveBytes(localKey, builtInSalt);
+                Rfc2898DeriveBytes pdb = new Rfc2898DeriveBytes(key, builtInSalt);
                 aes.Key = pdb.GetBytes(32);
                 aes.IV = pdb.GetBytes(16);
 
@@ -108,11 +107,10 @@ namespace TelnetProxy
         public static string Encrypt(string clearText, string key)
         {
             byte[] builtInSalt = { 0x50, 0x4C, 0x41, 0x43, 0x45, 0x48, 0x4F, 0x4C, 0x44, 0x45, 0x52, 0x30, 0x31 };
-            string localKey = key;
             byte[] clearBytes = Encoding.Unicode.GetBytes(clearText);
             using (Aes aes = Aes.Create())
             {
-                Rfc2898DeriveBytes pdb = new Rfc2898DeriveBytes(localKey, builtInSalt);
+                Rfc2898DeriveBytes pdb = new Rfc2898DeriveBytes(key, builtInSalt);
                 aes.Key = pdb.GetBytes(32);
                 aes.IV = pdb.GetBytes(16);
                 using (MemoryStream ms = new MemoryStream())
@@ -137,9 +135,7 @@ namespace TelnetProxy
         {
             try
             {
-                List<string> Arguments = new List<string>();
-                Arguments.AddRange(Interaction.Command().Split(','));
-                foreach (string argument in Arguments)
+                foreach (string argument in Interaction.Command().Split(','))
                 {
                     string ParamName = argument.Split('=')[0].ToUpper().Trim();
                     switch (ParamName)
