@@ -1,7 +1,7 @@
 Public Class NavisionCOMTests
 
     ''' <summary>
-    ''' Types Text into the field on Row from its first cell, as Module1 does: one WriteChar a key.
+    ''' Types Text into the field on Row from its first cell, as Telnet does: one WriteChar a key.
     ''' </summary>
     Private Shared Sub Type(Terminal As NavisionCOM, Row As Integer, Text As String)
         Terminal.CursorTop = Row
